@@ -15,7 +15,6 @@ Public Class LoadServiceStandIn
 
     Private ReadOnly state As XElement
     Private ReadOnly listener As New HttpListener()
-    Private validator As String()
 
     Public Sub New(prefix As String, stateFile As String)
         state = XElement.Load(stateFile)
@@ -93,8 +92,7 @@ Public Class LoadServiceStandIn
                 sps.SetElementValue(field, CStr(operation.Element("value")))
                 Return New XElement("return", $"SPS {CStr(sps.Attribute("id"))} {field} set to {sps.Element(field).Value}")
             Case "setValidator"
-                validator = {CStr(operation.Element("url")), CStr(operation.Element("ns"))}
-                Return New XElement("return", $"validator set: url {validator(0)}, ns {validator(1)}")
+                Return New XElement("return", $"validator set: url {CStr(operation.Element("url"))}, ns {CStr(operation.Element("ns"))}")
         End Select
         Throw New InvalidOperationException($"unknown operation {name}")
     End Function
